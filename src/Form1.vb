@@ -98,10 +98,13 @@ Public Class Form1
         WorkStatus.Visible = False
         WorkProgress.Visible = False
         WorkProgress.Value = 0
-        btnChecking.Visible = True
+        btnChecking.Visible = e.Error Is Nothing
         BtnClose.Visible = True
         GrpBoxStatus.Visible = True
         DataGrid1.Visible = True
+        If e.Error IsNot Nothing Then
+            MessageBox.Show("Error :" & e.Error.Message)
+        End If
     End Sub
 
     Private Sub BtnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClose.Click
@@ -113,13 +116,25 @@ Public Class Form1
         Try
             LblWait.Visible = True
             ProgressBar1.Visible = True
+            ProgressBar1.Value = 0
+            index = 5
             Timer1.Interval = 200
             Timer1.Start()
             btnChecking.Enabled = False
             BtnClose.Enabled = False
             btnExportToExcel.Enabled = False
+            ' ImportAccess closes the connection after an error; the next run opens it again.
+            If ObjCn.State = ConnectionState.Closed Then
+                ObjCn.Open()
+            End If
             ImportAccess(DataGrid1, Ds)
         Catch ex As Exception
+            Timer1.Stop()
+            LblWait.Visible = False
+            ProgressBar1.Visible = False
+            btnChecking.Enabled = True
+            BtnClose.Enabled = True
+            MessageBox.Show("Error :" & ex.Message)
         End Try
 
     End Sub
@@ -309,7 +324,11 @@ Public Class Form1
 
         Label5.Visible = False
         ProgressBar2.Visible = False
-        SaveExcel(strfilename, xRdr, sw, xmlDataDoc)
+        If e.Error Is Nothing Then
+            SaveExcel(strfilename, xRdr, sw, xmlDataDoc)
+        Else
+            MessageBox.Show("Error :" & e.Error.Message)
+        End If
         btnChecking.Enabled = True
         BtnClose.Enabled = True
 
@@ -367,7 +386,8 @@ Public Class Form1
 
 
         Catch ex As Exception
-
+            ' RunWorkerCompleted shows the error instead of saving.
+            Throw
         End Try
     End Sub
     ''' <summary>

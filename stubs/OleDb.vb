@@ -28,6 +28,12 @@ Namespace Global.System.Data.OleDb
         Public Sub Close()
             Connection.Close()
         End Sub
+
+        Public ReadOnly Property State() As ConnectionState
+            Get
+                Return Connection.State
+            End Get
+        End Property
     End Class
 
     Public Class OleDbCommand

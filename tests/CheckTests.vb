@@ -11,16 +11,49 @@ Public Class CheckedForm
 
     Public Sub New()
         CreateDatabase()
+        Form = Started()
+        CType(Find("btnChecking"), Button).PerformClick()
+        Grid = CType(CType(Find("DataGrid1"), DataGrid).DataSource, DataTable)
+    End Sub
+
+    ''' <summary>Shows a new Form1 and waits until its load has ended.</summary>
+    Public Shared Function Started() As Form1
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
-        Form = New Form1
-        Form.Show()
+        Dim form As New Form1
+        form.Show()
         Dim deadline As Date = Now.AddSeconds(60)
-        Do Until Find("btnChecking").Visible OrElse Now > deadline
+        Do Until form.Controls.Find("BtnClose", True)(0).Visible OrElse Now > deadline
             Application.DoEvents()
             Threading.Thread.Sleep(50)
         Loop
-        CType(Find("btnChecking"), Button).PerformClick()
-        Grid = CType(CType(Find("DataGrid1"), DataGrid).DataSource, DataTable)
+        Return form
+    End Function
+
+    ''' <summary>Runs action, closing each message box that it shows, and counts them.</summary>
+    Public Shared Function MessageBoxesShownBy(ByVal action As Action) As Integer
+        Dim shown As Integer = 0
+        Using closer As New Timer With {.Interval = 200}
+            AddHandler closer.Tick, Sub()
+                                        For Each box As Form In Application.OpenForms.Cast(Of Form).ToList
+                                            If Not TypeOf box Is Form1 Then
+                                                shown += 1
+                                                box.Close()
+                                            End If
+                                        Next
+                                    End Sub
+            closer.Start()
+            action()
+        End Using
+        Return shown
+    End Function
+
+    Public Sub Execute(ByVal sql As String)
+        Using connection As New SqliteConnection("Data Source=" & Database)
+            connection.Open()
+            Using command As New SqliteCommand(sql, connection)
+                command.ExecuteNonQuery()
+            End Using
+        End Using
     End Sub
 
     Public Function Find(ByVal name As String) As Control
@@ -74,9 +107,12 @@ Public Class CheckedForm
         list.Add(Answers("2516", "1000000000165", "3", "9"))
         list(14)(34) = "2"
         list.Add(Answers("2517", "1000000000173", "5", "9"))
+        ' A QN_REQUIRE_EDU code with spaces around it.
+        list.Add(Answers("2519", "1000000000190", "3", "9"))
+        list(16)(34) = " 1 "
         ' One code missing from its REF_ table.
         list.Add(Answers("2518", "1000000000181", "1", "1"))
-        list(16)(6) = "9"
+        list(17)(6) = "9"
         Return list
     End Function
 
@@ -151,6 +187,7 @@ Public Class CheckTests
     <InlineData("2514", "QN_LEVEL_EDU QN_ADDPROGRAM1", "QN_OCCUP_TYPE QN_CAUSE_NOWORK QN_REQUIRE_EDU")>
     <InlineData("2515", "QN_CAUSE_NOWORK QN_LEVEL_EDU QN_ADDPROGRAM1", "QN_OCCUP_TYPE QN_REQUIRE_EDU")>
     <InlineData("2516", "QN_CAUSE_NOWORK QN_ADDPROGRAM1", "QN_OCCUP_TYPE QN_LEVEL_EDU QN_REQUIRE_EDU")>
+    <InlineData("2519", "QN_CAUSE_NOWORK QN_LEVEL_EDU QN_ADDPROGRAM1", "QN_OCCUP_TYPE QN_REQUIRE_EDU")>
     <InlineData("2517", "สถานภาพการทำงานปัจจุบันไม่ถูกต้อง", "QN_OCCUP_TYPE QN_CAUSE_NOWORK QN_REQUIRE_EDU QN_LEVEL_EDU QN_ADDPROGRAM1")>
     Public Sub WorkStatusAndRequireEduChooseTheCheckedColumns(ByVal label As String, ByVal checkedFields As String, ByVal skippedFields As String)
         Dim messages As String = Checked.Messages(label)
@@ -166,6 +203,32 @@ Public Class CheckTests
     Public Sub CodeMissingFromItsRefTable()
         Assert.Equal(" รหัสความสามารถพิเศษ(QN_TALENT) ไม่ถูกต้อง,", Checked.Messages("2518"))
     End Sub
+    <Fact>
+    Public Sub StartWithoutDatabaseShowsTheErrorAndNoCheckButton()
+        File.Move(Checked.Database, Checked.Database & ".away")
+        Try
+            Dim form As Form1 = Nothing
+            Assert.Equal(1, CheckedForm.MessageBoxesShownBy(Sub() form = CheckedForm.Started()))
+            Assert.False(form.Controls.Find("btnChecking", True)(0).Visible)
+            form.Dispose()
+        Finally
+            File.Move(Checked.Database & ".away", Checked.Database)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CheckThatFailsShowsTheErrorAndGivesTheButtonsBack()
+        Checked.Execute("ALTER TABLE REF_UNIV RENAME TO REF_UNIV_AWAY")
+        Try
+            Assert.Equal(1, CheckedForm.MessageBoxesShownBy(Sub() CType(Checked.Find("btnChecking"), Button).PerformClick()))
+        Finally
+            Checked.Execute("ALTER TABLE REF_UNIV_AWAY RENAME TO REF_UNIV")
+        End Try
+        Assert.False(Checked.Find("LblWait").Visible)
+        Assert.True(Checked.Find("btnChecking").Enabled)
+        Assert.True(Checked.Find("BtnClose").Enabled)
+    End Sub
+
     <Fact>
     Public Sub ExportPutsEachValueUnderItsHeader()
         Dim worker As New ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True}

@@ -112,7 +112,7 @@ Public Class CheckFieldQuestionaire
 
         ' Source column 34 goes to result column 35. Its value decides which later groups of
         ' columns are checked.
-        tmp = Ds.Tables(0).Rows(iRow).Item(34).ToString
+        tmp = Trim(Ds.Tables(0).Rows(iRow).Item(34).ToString)
         drwTmp(35) = tmp
         If Not CheckingDBNull(tmp) Then
             Try
