@@ -148,8 +148,8 @@ Public Class Form1
         '' call initial Arraylist qn_work_status
         _Obj.IntitialArrayList(ObjCn)
         Try
-            Dim rowCount As Integer = CInt(Ds.Tables(0).Rows.Count)
-            Dim fieldCount As Integer = CInt(Ds.Tables(0).Columns.Count)
+            Dim rowCount As Integer = Ds.Tables(0).Rows.Count
+            Dim fieldCount As Integer = Ds.Tables(0).Columns.Count
             '---- check column-----
 
             If fieldCount <> 53 Then
@@ -167,7 +167,7 @@ Public Class Form1
                 '-- Check Citizen ID--
                 Dim Row11 As DataRow
                 Dim idCard, state_id, qn_work_status As Object
-                For row = 0 To CInt(rowCount) - 1
+                For row = 0 To rowCount - 1
                     Row11 = DsErr.Tables(0).NewRow
                     _Obj.CheckRecordNormal(Ds, Row11, row, 0, " ปีการศึกษา", 2, index)
                     state_id = Trim(Ds.Tables(0).Rows(row)(19).ToString)
