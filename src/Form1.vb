@@ -165,16 +165,16 @@ Public Class Form1
                 chkError = 0
                 Timer1.Start()
                 '-- Check Citizen ID--
-                Dim Row11 As DataRow
+                Dim ErrorRow As DataRow
                 Dim idCard, state_id, qn_work_status As Object
                 For row = 0 To rowCount - 1
-                    Row11 = DsErr.Tables(0).NewRow
-                    _Obj.CheckRecordNormal(Ds, Row11, row, 0, " ปีการศึกษา", 2, index)
+                    ErrorRow = DsErr.Tables(0).NewRow
+                    _Obj.CheckRecordNormal(Ds, ErrorRow, row, 0, " ปีการศึกษา", 2, index)
                     state_id = Trim(Ds.Tables(0).Rows(row)(19).ToString)
                     idCard = Trim(Ds.Tables(0).Rows(row)(1).ToString)
                     ' Source column 1 goes to error-table column 2 because of the leading status
                     ' column.
-                    Row11.Item(2) = idCard
+                    ErrorRow.Item(2) = idCard
 
                     ' Rows whose column 19 is "09" skip the format, checksum and duplicate checks
                     ' and only need a non-empty ID.
@@ -187,17 +187,17 @@ Public Class Form1
                                 ' length.
                                 Dim converId As Long = Convert.ToInt64(CStr(idCard))
                                 If CStr(idCard).Length <> 13 Then
-                                    Row11.Item(0) += " รหัสประจำตัวประชาชนไม่เท่ากับ 13 หลัก,"
+                                    ErrorRow.Item(0) += " รหัสประจำตัวประชาชนไม่เท่ากับ 13 หลัก,"
                                     index = 1
                                 Else
                                     If Not CheckCITIZEN_ID(CStr(idCard)) Then
-                                        Row11.Item(0) += " รหัสประจำตัวประชาชนไม่ถูกต้อง,"
+                                        ErrorRow.Item(0) += " รหัสประจำตัวประชาชนไม่ถูกต้อง,"
                                         index = 1
                                     Else
                                         'Checkข้อมูลซ้ำในการ Import To Access
                                         If _Obj.ALCitizen.Count > 0 Then
                                             If _Obj.ALCitizen.IndexOf(idCard) <> -1 Then
-                                                Row11.Item(0) += " รหัสประจำตัวประชาชนซ้ำกัน,"
+                                                ErrorRow.Item(0) += " รหัสประจำตัวประชาชนซ้ำกัน,"
                                                 index = 1
                                             Else
                                                 _Obj.ALCitizen.Add(idCard)
@@ -209,33 +209,33 @@ Public Class Form1
                                 End If
 
                             Catch ex As Exception
-                                Row11.Item(0) += " รหัสประจำตัวประชาชนต้องเป็นตัวเลขเท่านั้น,"
+                                ErrorRow.Item(0) += " รหัสประจำตัวประชาชนต้องเป็นตัวเลขเท่านั้น,"
                                 index = 1
 
                             End Try
                         Else
-                            Row11.Item(0) += "รหัสประจำตัวประชาชนเป็นค่าว่าง, "
+                            ErrorRow.Item(0) += "รหัสประจำตัวประชาชนเป็นค่าว่าง, "
                             index = 1
 
                         End If
                     Else
                         If _Obj.CheckingDBNull(idCard) Then
-                            Row11.Item(0) += "รหัสประจำตัวประชาชนเป็นค่าว่าง, "
+                            ErrorRow.Item(0) += "รหัสประจำตัวประชาชนเป็นค่าว่าง, "
                             index = 1
                         End If
                     End If
-                    _Obj.CheckRecordOneField(Ds, Row11, row, 2, " รหัสสถานศึกษา", _Obj.AlUniv, index)
+                    _Obj.CheckRecordOneField(Ds, ErrorRow, row, 2, " รหัสสถานศึกษา", _Obj.AlUniv, index)
 
                     qn_work_status = Trim(Ds.Tables(0).Rows(row)(3).ToString)
                     ' Source column 3 goes to error-table column 4.
-                    Row11.Item(4) = qn_work_status
+                    ErrorRow.Item(4) = qn_work_status
                     If Not _Obj.CheckingDBNull(qn_work_status) Then
                         Try
                             Dim converId As Long = Convert.ToInt64(CStr(qn_work_status))
 
                             Dim checkStatusWork As Object = _Obj.ALQnWorkStatus.IndexOf(qn_work_status)
                             If (checkStatusWork = -1) Then
-                                Row11.Item(0) += " สถานภาพการทำงานปัจจุบันไม่ถูกต้อง,"
+                                ErrorRow.Item(0) += " สถานภาพการทำงานปัจจุบันไม่ถูกต้อง,"
                                 index = 1
                             Else
                                 ' qn_work_status is a string here. The comparison with a number
@@ -243,33 +243,33 @@ Public Class Form1
                                 ' Int64 check succeeded. Listed statuses other than 1 to 4 get no
                                 ' field checks.
                                 If qn_work_status = 1 Then
-                                    _Obj.Check_5_To_30(Ds, Row11, row, index)
-                                    _Obj.Check_35(Ds, Row11, row, index)
+                                    _Obj.Check_5_To_30(Ds, ErrorRow, row, index)
+                                    _Obj.Check_35(Ds, ErrorRow, row, index)
                                 ElseIf qn_work_status = 2 Then
-                                    _Obj.Check_5_To_30(Ds, Row11, row, index)
-                                    _Obj.Check_36_To_43(Ds, Row11, row, index)
-                                    _Obj.Check_44_To_53(Ds, Row11, row, index)
+                                    _Obj.Check_5_To_30(Ds, ErrorRow, row, index)
+                                    _Obj.Check_36_To_43(Ds, ErrorRow, row, index)
+                                    _Obj.Check_44_To_53(Ds, ErrorRow, row, index)
                                 ElseIf qn_work_status = 3 Then
-                                    _Obj.Check_31_To_34(Ds, Row11, row, index)
-                                    _Obj.Check_35(Ds, Row11, row, index)
+                                    _Obj.Check_31_To_34(Ds, ErrorRow, row, index)
+                                    _Obj.Check_35(Ds, ErrorRow, row, index)
                                 ElseIf qn_work_status = 4 Then
-                                    _Obj.Check_36_To_43(Ds, Row11, row, index)
-                                    _Obj.Check_44_To_53(Ds, Row11, row, index)
+                                    _Obj.Check_36_To_43(Ds, ErrorRow, row, index)
+                                    _Obj.Check_44_To_53(Ds, ErrorRow, row, index)
                                 End If
                             End If
 
                         Catch ex As Exception
-                            Row11.Item(0) += " สถานภาพการทำงานปัจจุบันต้องเป็นตัวเลขเท่านั้น,"
+                            ErrorRow.Item(0) += " สถานภาพการทำงานปัจจุบันต้องเป็นตัวเลขเท่านั้น,"
                             index = 1
                         End Try
                     Else
-                        Row11.Item(0) += " สถานภาพการทำงานปัจจุบันเป็นค่าว่าง,"
+                        ErrorRow.Item(0) += " สถานภาพการทำงานปัจจุบันเป็นค่าว่าง,"
                         index = 1
                     End If
                     ' The local index is the per-row error flag, set to 1 by any failed check.
                     ' Faulty rows go to the error table, so count + countError equals rowCount.
                     If index = 1 Then
-                        DsErr.Tables(0).Rows.Add(Row11)
+                        DsErr.Tables(0).Rows.Add(ErrorRow)
                         countError += 1
                     Else
                         count += 1
