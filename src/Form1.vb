@@ -398,10 +398,10 @@ Public Class Form1
         If SaveFileDialog1.ShowDialog = DialogResult.OK Then
             strfilename = SaveFileDialog1.FileName
             ' The file receives the XSLT output text, whatever extension the user picked.
-            Dim newReader As System.IO.StreamWriter = New System.IO.StreamWriter(strfilename, False)
-            newReader.Write(sw.ToString)
-            newReader.Close()
-            newReader = Nothing
+            Dim newWriter As System.IO.StreamWriter = New System.IO.StreamWriter(strfilename, False)
+            newWriter.Write(sw.ToString)
+            newWriter.Close()
+            newWriter = Nothing
 
             ' The export button reappears only after another checking run finishes its timer
             ' cycle.
